@@ -9,6 +9,15 @@ namespace RaldaNia {
     [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden | TypeLibTypeFlags.FDispatchable)]
     public interface _DX360VideoPlayerLite {
         
+        [DispIdAttribute(1)]
+        bool XAspectRatio { get; set; }
+        
+        [DispIdAttribute(2)]
+        bool XLoop { get; set; }
+        
+        [DispIdAttribute(3)]
+        bool XMute { get; set; }
+        
         [DispIdAttribute(5)]
         [return: MarshalAs(UnmanagedType.BStr)]
         [MethodImplAttribute(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
@@ -142,31 +151,50 @@ namespace RaldaNia {
         void OnFinish();
     }
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_ClickEventHandler();
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_DblClickEventHandler();
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_MouseDownEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int x, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int y);
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_MouseMoveEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int x, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int y);
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_MouseUpEventHandler(short Button, short Shift, [ComAliasName("stdole.OLE_XPOS_PIXELS")] int x, [ComAliasName("stdole.OLE_YPOS_PIXELS")] int y);
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_OnFinishEventHandler();
     
-    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
     [ComVisibleAttribute(false)]
     public delegate void _DX360VideoPlayerLiteEvents_OnPlayingEventHandler();
+    
+    [ComImportAttribute()]
+    [GuidAttribute("2FDB6D98-0EAD-4DFA-9F59-E72D4CF40445")]
+    [CoClassAttribute(typeof(X360VideoPlayerLiteClass))]
+    public interface X360VideoPlayerLite : _DX360VideoPlayerLite, _DX360VideoPlayerLiteEvents_Event {
+    }
+    
+    [ComEventInterfaceAttribute(typeof(_DX360VideoPlayerLiteEvents), typeof(_DX360VideoPlayerLiteEvents_EventProvider))]
+    [TypeLibTypeAttribute(TypeLibTypeFlags.FHidden)]
+    [ComVisibleAttribute(false)]
+    public interface _DX360VideoPlayerLiteEvents_Event {
+        void add_OnFinish(_DX360VideoPlayerLiteEvents_OnFinishEventHandler handler);
+        void remove_OnFinish(_DX360VideoPlayerLiteEvents_OnFinishEventHandler handler);
+        void add_OnPlaying(_DX360VideoPlayerLiteEvents_OnPlayingEventHandler handler);
+        void remove_OnPlaying(_DX360VideoPlayerLiteEvents_OnPlayingEventHandler handler);
+        void add_MouseUp(_DX360VideoPlayerLiteEvents_MouseUpEventHandler handler);
+        void remove_MouseUp(_DX360VideoPlayerLiteEvents_MouseUpEventHandler handler);
+        void add_MouseMove(_DX360VideoPlayerLiteEvents_MouseMoveEventHandler handler);
+        void remove_MouseMove(_DX360VideoPlayerLiteEvents_MouseMoveEventHandler handler);
+        void add_MouseDown(_DX360VideoPlayerLiteEvents_MouseDownEventHandler handler);
+        void remove_MouseDown(_DX360VideoPlayerLiteEvents_MouseDownEventHandler handler);
+        void add_DblClick(_DX360VideoPlayerLiteEvents_DblClickEventHandler handler);
+        void remove_DblClick(_DX360VideoPlayerLiteEvents_DblClickEventHandler handler);
+        void add_Click(_DX360VideoPlayerLiteEvents_ClickEventHandler handler);
+        void remove_Click(_DX360VideoPlayerLiteEvents_ClickEventHandler handler);
+    }
 }
