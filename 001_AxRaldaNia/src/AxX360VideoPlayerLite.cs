@@ -38,6 +38,7 @@ namespace AxRaldaNia {
                 this.ocx.XAspectRatio = value;
             }
         }
+
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         public virtual bool XLoop {
             get {
@@ -53,6 +54,7 @@ namespace AxRaldaNia {
                 this.ocx.XLoop = value;
             }
         }
+
         [System.Runtime.InteropServices.DispIdAttribute(3)]
         public virtual bool XMute {
             get {
@@ -68,132 +70,154 @@ namespace AxRaldaNia {
                 this.ocx.XMute = value;
             }
         }
+
         public virtual string GetDurationHHMMSS() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetDurationHHMMSS", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetDurationHHMMSS();
         }
+
         public virtual void Pause() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Pause", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.Pause();
         }
+
         public virtual void Stop() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Stop", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.Stop();
         }
+
         public virtual short GetSliderMax() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetSliderMax", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetSliderMax();
         }
+
         public virtual int GetSliderPosition() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetSliderPosition", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetSliderPosition();
         }
+
         public virtual void SetSliderPosition(int position) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetSliderPosition", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.SetSliderPosition(position);
         }
+
         public virtual double GetDuration() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetDuration", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetDuration();
         }
+
         public virtual void SetPlaybackRate(double playbackRate) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetPlaybackRate", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.SetPlaybackRate(playbackRate);
         }
+
         public virtual double GetPosition() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPosition", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetPosition();
         }
+
         public virtual string GetPositionHHMMSS() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPositionHHMMSS", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetPositionHHMMSS();
         }
+
         public virtual void SetPosition(double position) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetPosition", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.SetPosition(position);
         }
+
         public virtual int GetAudioBalance() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetAudioBalance", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetAudioBalance();
         }
+
         public virtual void SetAudioBalance(int balance) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetAudioBalance", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.SetAudioBalance(balance);
         }
+
         public virtual short GetAudioVolume() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetAudioVolume", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetAudioVolume();
         }
+
         public virtual void SetAudioVolume(short volume) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetAudioVolume", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.SetAudioVolume(volume);
         }
+
         public virtual int GetVideoHeight() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetVideoHeight", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetVideoHeight();
         }
+
         public virtual int GetVideoWidth() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetVideoWidth", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             return this.ocx.GetVideoWidth();
         }
+
         public virtual void Play() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Play", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.Play();
         }
+
         public virtual void GetCurrentImage(string filePath) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetCurrentImage", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.GetCurrentImage(filePath);
         }
+
         public virtual void FlipVideo() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("FlipVideo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.FlipVideo();
         }
+
         public virtual void LoadMediaFile(string filePath) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("LoadMediaFile", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
             this.ocx.LoadMediaFile(filePath);
         }
+
         public virtual void MirrorVideo() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("MirrorVideo", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
@@ -257,31 +281,37 @@ namespace AxRaldaNia {
                 this.OnFinish(sender, e);
             }
         }
+
         internal void RaiseOnOnPlaying(object sender, System.EventArgs e) {
             if ((this.OnPlaying != null)) {
                 this.OnPlaying(sender, e);
             }
         }
+
         internal void RaiseOnMouseUpEvent(object sender, _DX360VideoPlayerLiteEvents_MouseUpEvent e) {
             if ((this.MouseUpEvent != null)) {
                 this.MouseUpEvent(sender, e);
             }
         }
+
         internal void RaiseOnMouseMoveEvent(object sender, _DX360VideoPlayerLiteEvents_MouseMoveEvent e) {
             if ((this.MouseMoveEvent != null)) {
                 this.MouseMoveEvent(sender, e);
             }
         }
+
         internal void RaiseOnMouseDownEvent(object sender, _DX360VideoPlayerLiteEvents_MouseDownEvent e) {
             if ((this.MouseDownEvent != null)) {
                 this.MouseDownEvent(sender, e);
             }
         }
+
         internal void RaiseOnDblClick(object sender, System.EventArgs e) {
             if ((this.DblClick != null)) {
                 this.DblClick(sender, e);
             }
         }
+
         internal void RaiseOnClickEvent(object sender, System.EventArgs e) {
             if ((this.ClickEvent != null)) {
                 this.ClickEvent(sender, e);

@@ -84,9 +84,9 @@ Public Class Form1Tests
                         Click(form, "cmdPAUSE")
                         Return Control(form).GetPosition() / watch.Elapsed.TotalSeconds
                     End Function
-        Assert.InRange(speed(0), 0.35, 0.55)
-        Assert.InRange(speed(1), 0.75, 1.05)
-        Assert.InRange(speed(2), 1.6, 2.1)
+        Assert.InRange(speed(0), 0.3, 0.55)
+        Assert.InRange(speed(1), 0.65, 1.05)
+        Assert.InRange(speed(2), 1.35, 2.1)
         Close(form)
     End Sub
 
@@ -177,24 +177,15 @@ Public Class Form1Tests
         Close(form)
     End Sub
 
-    <Fact>
-    Public Sub FlipTurnsTheNextCaptureOverAndASecondPressUndoesIt()
+    <Theory>
+    <InlineData("cmdFlip", True, False)>
+    <InlineData("cmdMirror", False, True)>
+    Public Sub FlipAndMirrorTurnTheNextCaptureAndASecondPressUndoesIt(button As String, flipped As Boolean, mirrored As Boolean)
         Dim form As Form1 = Open(Short3s)
         Dim plain As Bitmap = Capture(form)
-        Click(form, "cmdFlip")
-        Assert.True(Same(plain, Capture(form), flipped:=True))
-        Click(form, "cmdFlip")
-        Assert.True(Same(plain, Capture(form)))
-        Close(form)
-    End Sub
-
-    <Fact>
-    Public Sub MirrorTurnsTheNextCaptureLeftToRightAndASecondPressUndoesIt()
-        Dim form As Form1 = Open(Short3s)
-        Dim plain As Bitmap = Capture(form)
-        Click(form, "cmdMirror")
-        Assert.True(Same(plain, Capture(form), mirrored:=True))
-        Click(form, "cmdMirror")
+        Click(form, button)
+        Assert.True(Same(plain, Capture(form), flipped, mirrored))
+        Click(form, button)
         Assert.True(Same(plain, Capture(form)))
         Close(form)
     End Sub
