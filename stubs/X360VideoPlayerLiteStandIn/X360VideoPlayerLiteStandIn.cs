@@ -92,7 +92,7 @@ namespace RaldaNia
         public double GetPosition() { return position; }
         public string GetPositionHHMMSS() { return HHMMSS(position); }
         public void SetPosition(double Position) { position = Math.Max(0, Math.Min(Position, duration)); }
-        public double GetPlaybackRate() { return rate; }
+        public double GetPlaybackRate() { throw new NotSupportedException(); }
         public void SetPlaybackRate(double PlaybackRate) { rate = PlaybackRate; }
         public int GetAudioBalance() { return balance; }
         public void SetAudioBalance(int Balance) { balance = Balance; }
