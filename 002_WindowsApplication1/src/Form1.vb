@@ -95,7 +95,7 @@ Public Class Form1
     End Sub
 
     Private Sub cmdSetCurPos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSetCurPos.Click
-        X360VideoPlayerLite1.SetPosition(txtSetCurPos.Text)
+        If IsNumeric(txtSetCurPos.Text) Then X360VideoPlayerLite1.SetPosition(txtSetCurPos.Text)
     End Sub
 
     Private Sub X360VideoPlayerLite1_OnPlaying(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles X360VideoPlayerLite1.OnPlaying

@@ -115,6 +115,11 @@ Public Class Form1Tests
         Click(form, "cmdSetCurPos")
         Assert.Equal(1.5, Control(form).GetPosition(), 3)
         Assert.Equal(500, Control(form).GetSliderPosition())
+        For Each typed As String In {"", "abc"}
+            Find(Of TextBox)(form, "txtSetCurPos").Text = typed
+            Click(form, "cmdSetCurPos")
+            Assert.Equal(1.5, Control(form).GetPosition(), 3)
+        Next
         Close(form)
     End Sub
 
