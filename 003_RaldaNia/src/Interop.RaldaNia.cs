@@ -237,7 +237,7 @@ namespace RaldaNia
         public void remove_OnFinish(_DX360VideoPlayerLiteEvents_OnFinishEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -288,7 +288,7 @@ namespace RaldaNia
         public void remove_OnPlaying(_DX360VideoPlayerLiteEvents_OnPlayingEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -329,7 +329,7 @@ namespace RaldaNia
         public void remove_MouseUp(_DX360VideoPlayerLiteEvents_MouseUpEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -371,7 +371,7 @@ namespace RaldaNia
         public void remove_MouseMove(_DX360VideoPlayerLiteEvents_MouseMoveEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -412,7 +412,7 @@ namespace RaldaNia
         public void remove_MouseDown(_DX360VideoPlayerLiteEvents_MouseDownEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -453,7 +453,7 @@ namespace RaldaNia
         public void remove_DblClick(_DX360VideoPlayerLiteEvents_DblClickEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
@@ -494,7 +494,7 @@ namespace RaldaNia
         public void remove_Click(_DX360VideoPlayerLiteEvents_ClickEventHandler handler)
         {
             lock(this) {
-                int count = m_aEventSinkHelpers.Count;
+                int count = (m_aEventSinkHelpers == null) ? 0 : m_aEventSinkHelpers.Count;
                 for (int index = 0; index < count; index++)
                 {
                     _DX360VideoPlayerLiteEvents_SinkHelper helper = (_DX360VideoPlayerLiteEvents_SinkHelper) m_aEventSinkHelpers[index];
