@@ -131,23 +131,15 @@ Public Class Form1Tests
         Close(form)
     End Sub
 
-    <Fact>
-    Public Sub AspectRatioBoxSetsTheControl()
+    <Theory>
+    <InlineData("chkAspectRatio", "XAspectRatio")>
+    <InlineData("chkMute", "XMute")>
+    Public Sub AspectRatioAndMuteBoxesSetTheControlEachClick(box As String, [property] As String)
         Dim form As Form1 = Open(Short3s)
-        Toggle(form, "chkAspectRatio")
-        Assert.False(Control(form).XAspectRatio)
-        Toggle(form, "chkAspectRatio")
-        Assert.True(Control(form).XAspectRatio)
-        Close(form)
-    End Sub
-
-    <Fact>
-    Public Sub MuteBoxSetsTheControl()
-        Dim form As Form1 = Open(Short3s)
-        Toggle(form, "chkMute")
-        Assert.True(Control(form).XMute)
-        Toggle(form, "chkMute")
-        Assert.False(Control(form).XMute)
+        For Each press As Integer In {1, 2}
+            Toggle(form, box)
+            Assert.Equal(Find(Of CheckBox)(form, box).Checked, CBool(CallByName(Control(form), [property], CallType.Get)))
+        Next
         Close(form)
     End Sub
 
