@@ -24,14 +24,12 @@ namespace AxRaldaNia
 
         public virtual void OnFinish()
         {
-            System.EventArgs e = new System.EventArgs();
-            parent.RaiseOnOnFinish(parent, e);
+            parent.RaiseOnOnFinish(parent, new System.EventArgs());
         }
 
         public virtual void OnPlaying()
         {
-            System.EventArgs e = new System.EventArgs();
-            parent.RaiseOnOnPlaying(parent, e);
+            parent.RaiseOnOnPlaying(parent, new System.EventArgs());
         }
 
         /// <summary>
@@ -40,32 +38,27 @@ namespace AxRaldaNia
         /// </summary>
         public virtual void MouseUp(short button, short shift, int x, int y)
         {
-            _DX360VideoPlayerLiteEvents_MouseUpEvent e = new _DX360VideoPlayerLiteEvents_MouseUpEvent(button, shift, x, y);
-            parent.RaiseOnMouseUpEvent(parent, e);
+            parent.RaiseOnMouseUpEvent(parent, new _DX360VideoPlayerLiteEvents_MouseUpEvent(button, shift, x, y));
         }
 
         public virtual void MouseMove(short button, short shift, int x, int y)
         {
-            _DX360VideoPlayerLiteEvents_MouseMoveEvent e = new _DX360VideoPlayerLiteEvents_MouseMoveEvent(button, shift, x, y);
-            parent.RaiseOnMouseMoveEvent(parent, e);
+            parent.RaiseOnMouseMoveEvent(parent, new _DX360VideoPlayerLiteEvents_MouseMoveEvent(button, shift, x, y));
         }
 
         public virtual void MouseDown(short button, short shift, int x, int y)
         {
-            _DX360VideoPlayerLiteEvents_MouseDownEvent e = new _DX360VideoPlayerLiteEvents_MouseDownEvent(button, shift, x, y);
-            parent.RaiseOnMouseDownEvent(parent, e);
+            parent.RaiseOnMouseDownEvent(parent, new _DX360VideoPlayerLiteEvents_MouseDownEvent(button, shift, x, y));
         }
 
         public virtual void DblClick()
         {
-            System.EventArgs e = new System.EventArgs();
-            parent.RaiseOnDblClick(parent, e);
+            parent.RaiseOnDblClick(parent, new System.EventArgs());
         }
 
         public virtual void Click()
         {
-            System.EventArgs e = new System.EventArgs();
-            parent.RaiseOnClickEvent(parent, e);
+            parent.RaiseOnClickEvent(parent, new System.EventArgs());
         }
 
     }
