@@ -195,13 +195,10 @@ namespace RaldaNia
         /// </summary>
         private void Init()
         {
-            UCOMIConnectionPoint tempConnectionPoint;
-            Guid tempGuid;
-            // This GUID names the outgoing event interface whose connection point is requested
-            // from the container.
-            tempGuid = new Guid(new byte[] {72,49,42,31,17,50,239,72,188,202,93,184,209,130,238,94});
-            m_ConnectionPointContainer.FindConnectionPoint(ref tempGuid, out tempConnectionPoint);
-            m_ConnectionPoint = tempConnectionPoint;
+            // The connection point is requested from the container by the GUID of the outgoing
+            // event interface.
+            Guid eventsGuid = typeof(_DX360VideoPlayerLiteEvents).GUID;
+            m_ConnectionPointContainer.FindConnectionPoint(ref eventsGuid, out m_ConnectionPoint);
             // A fresh list replaces any earlier one, which matters when Init runs again after the
             // last handler was removed and the list was dropped.
             m_aEventSinkHelpers = new System.Collections.ArrayList();
@@ -217,12 +214,10 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
                 // Advise connects the helper to the control before its delegate is stored. Both
                 // steps happen under the lock, so other add and remove calls never see a
                 // half-built helper in the list.
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_OnFinishDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -274,9 +269,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_OnPlayingDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -315,9 +308,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_MouseUpDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -357,9 +348,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_MouseMoveDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -398,9 +387,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_MouseDownDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -439,9 +426,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_DblClickDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
@@ -480,9 +465,7 @@ namespace RaldaNia
             lock(this) {
                 if (m_ConnectionPoint == null) Init();
                 _DX360VideoPlayerLiteEvents_SinkHelper helper = new _DX360VideoPlayerLiteEvents_SinkHelper();
-                int cookie;
-                m_ConnectionPoint.Advise(helper, out cookie);
-                helper.m_dwCookie = cookie;
+                m_ConnectionPoint.Advise(helper, out helper.m_dwCookie);
                 helper.m_ClickDelegate = handler;
                 m_aEventSinkHelpers.Add(helper);
             }
