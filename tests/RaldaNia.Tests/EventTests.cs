@@ -1,5 +1,5 @@
-// Job 18: the control's events reach the wrapper's subscribers. Job 19: the interop event provider
-// advises and unadvises one sink a handler at the control's connection point.
+// The control's events reach the wrapper's subscribers, and the interop event provider advises and
+// unadvises one sink a handler at the control's connection point.
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;

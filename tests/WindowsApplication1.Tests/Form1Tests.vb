@@ -1,5 +1,5 @@
-' One test a job of Form1, through the form as the program joins it to the player control, then the
-' branches those jobs rest on.
+' Each thing Form1 does for its user, through the form as the program joins it to the player control,
+' then the branches those rest on.
 Public Class Form1Tests
 
     Private Shared ReadOnly Short3s As String = Clip(3, "320x240")
